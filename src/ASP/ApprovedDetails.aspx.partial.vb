@@ -1,0 +1,3 @@
+Partial Public Class Indent_ApprovedDetails
+    Implements System.Web.SessionState.IRequiresSessionState
+End Class
