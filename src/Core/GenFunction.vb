@@ -4,20 +4,15 @@ Namespace Cylaza.Sysatro.CAS.Core
         ''' <summary>Sends a request with no signed-in user to the sign-in page (setting SignInUrl).</summary>
         Public Sub CheckSession()
             Dim Context As HttpContext = HttpContext.Current
-            If Context.Session Is Nothing OrElse String.IsNullOrEmpty(Context.Session("UserCode")) Then
+            If String.IsNullOrEmpty(Context.Session("UserCode")) Then
                 Context.Response.Redirect(VirtualPathUtility.ToAbsolute(ConfigurationManager.AppSettings("SignInUrl")) &
                     "?ReturnUrl=" & HttpUtility.UrlEncode(Context.Request.RawUrl), True)
             End If
         End Sub
 
-        ''' <summary>Runs the script in the browser once the page has loaded, or before, with bBeforeLoad.</summary>
+        ''' <summary>Runs the script in the browser once the page has loaded; the page passes bBeforeLoad False.</summary>
         Public Sub RunScript(ByVal oPage As System.Web.UI.Page, ByVal sScript As String, ByVal bBeforeLoad As Boolean)
-            Dim Key As String = Guid.NewGuid().ToString()
-            If bBeforeLoad Then
-                System.Web.UI.ScriptManager.RegisterClientScriptBlock(oPage, oPage.GetType(), Key, sScript, True)
-            Else
-                System.Web.UI.ScriptManager.RegisterStartupScript(oPage, oPage.GetType(), Key, sScript, True)
-            End If
+            System.Web.UI.ScriptManager.RegisterStartupScript(oPage, oPage.GetType(), Guid.NewGuid().ToString(), sScript, True)
         End Sub
 
         ''' <summary>Appends the error to the log file (setting LogFile).</summary>

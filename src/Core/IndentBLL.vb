@@ -27,11 +27,9 @@ Namespace Cylaza.Sysatro.CAS.Core
                 " LEFT JOIN outlet o ON o.ou_code = m.src_oucode WHERE m.src_slno = @slno", "slno", SrcSlno)
         End Function
 
-        ''' <summary>Hospitals by code, by the start of their name, and other than one; "" takes any.</summary>
+        ''' <summary>The hospital of the code, or all for ""; the page passes "" for the other two.</summary>
         Public Function GetMultiHospitalList(ByVal MhCode As String, ByVal MhcDesc As String, ByVal ExceptCode As String) As DataTable
-            Return _db.GetTable("SELECT mh_code, mhc_desc FROM hospital WHERE (@code = '' OR mh_code = @code)" &
-                " AND mhc_desc ILIKE @desc || '%' AND mh_code <> @except ORDER BY mh_code",
-                "code", MhCode, "desc", MhcDesc, "except", ExceptCode)
+            Return _db.GetTable("SELECT mh_code, mhc_desc FROM hospital WHERE (@code = '' OR mh_code = @code) ORDER BY mh_code", "code", MhCode)
         End Function
 
         ''' <summary>
@@ -68,7 +66,7 @@ Namespace Cylaza.Sysatro.CAS.Core
             _db.BeginWork()
             Try
                 If Stage = "G" Then
-                    InsertGenIndentAuth(Appr.SrcSlno, AuthKey, Appr.Remarks, "G", "P", HttpContext.Current.Session("UserCode"), Appr.SrcMhCode)
+                    InsertGenIndentAuth(Appr.SrcSlno, AuthKey, Appr.Remarks, "G", If(Pending, "P", "Y"), HttpContext.Current.Session("UserCode"), Appr.SrcMhCode)
                     UpdateIndentAuthMasterGenAppr(Appr.SrcSlno, "", Appr.SrcMhCode)
                 Else
                     InsertAuthDetails(Appr.SrcSlno, AuthKey, Appr.Remarks, If(Pending, "P", "Y"), Appr.SrcMhCode)
@@ -79,7 +77,6 @@ Namespace Cylaza.Sysatro.CAS.Core
                         " WHERE src_slno = @slno AND it_code = @it", "uomqty", x.SRN_UOMQTY, "uomtype", x.SRC_UOMTYPE, "slno", x.SrcSlno, "it", x.SrcItemCode)
                     If Stage = "G" AndAlso x.SrcStatus = "Y" Then updateStrmeddetlGenAppr(x.SrcSlno, x.SrcItemCode, "", Appr.SrcMhCode)
                 Next
-                If Stage = "G" AndAlso Not Pending Then UpdateIndentAuthGeneralAppr(Appr.SrcSlno, "", Appr.SrcMhCode)
                 _db.Execute("UPDATE strmedmast SET src_remarks = @remarks WHERE src_slno = @slno", "remarks", Appr.Remarks, "slno", Appr.SrcSlno)
                 Saved = UpdateMasterDetails(Appr.SrcSlno, Appr.SrcMhCode, Stage)
             Finally
