@@ -14,7 +14,7 @@ Public Class ApprovalCallTests
         Assert.Equal(SrcSlno & "D Y ward checked TU1 TH1 N", Stored(DeptAuth, SrcSlno))
         Assert.True(Host.CallPage("UpdateDetail", "Y", "35", SrcSlno, "TI1", TestData.Hospital, "D"))
         Assert.True(Host.CallPage("UpdateDetail", "R", "40", SrcSlno, "TI2", TestData.Hospital, "D"))
-        Assert.Equal("TI1 Y 35 , TI2 R 40 ", TestData.Lines(SrcSlno, "dept"))
+        Assert.Equal("TI1 Y 35  , TI2 R 40  ", TestData.Lines(SrcSlno, "dept"))
         Assert.False(Host.CallPage("UpdateMaster", SrcSlno, "OTHER", "D"))
         Assert.True(Host.CallPage("UpdateMaster", SrcSlno, TestData.Hospital, "D"))
         Assert.Equal("D", Stored("SELECT src_apprstage FROM strmedmast WHERE src_slno = @slno", SrcSlno))
@@ -41,7 +41,7 @@ Public Class ApprovalCallTests
             " INSERT INTO indentauth (src_slno, iac_type, aic_slno, iac_status) VALUES (@slno, 'D', @slno, 'Y')", "slno", SrcSlno)
 
         Assert.True(Host.CallPage("DeleteDeptArrovalDetails", SrcSlno, "", TestData.Hospital))
-        Assert.Equal("TI1   , TI2   ", TestData.Lines(SrcSlno, "dept"))
+        Assert.Equal("TI1    , TI2    ", TestData.Lines(SrcSlno, "dept"))
         Assert.Equal("", SaveTests.AuthRecords(SrcSlno))
         Assert.Equal("N", Stored("SELECT src_apprstage FROM strmedmast WHERE src_slno = @slno", SrcSlno))
         Dim Browser As New Site()

@@ -32,6 +32,10 @@ Public Class Site
                 Fields(Name) = If(Attribute(m.Value, "value"), "")
             End If
         Next
+        For Each m As Match In Regex.Matches(Html, "<select name=""([^""]*)"".*?</select>", RegexOptions.Singleline)
+            Dim Chosen As Match = Regex.Match(m.Value, "<option selected=""selected"" value=""([^""]*)""")
+            Fields(m.Groups(1).Value) = If(Chosen.Success, Chosen, Regex.Match(m.Value, "<option value=""([^""]*)""")).Groups(1).Value
+        Next
         Fields("txtRemarks") = HttpUtility.HtmlDecode(Regex.Match(Html, "<textarea name=""txtRemarks""[^>]*>([^<]*)</textarea>").Groups(1).Value)
         For i As Integer = 0 To Changes.Length - 2 Step 2
             If Changes(i + 1) Is Nothing Then Fields.Remove(Changes(i)) Else Fields(Changes(i)) = Changes(i + 1)
@@ -62,6 +66,12 @@ Public Class Site
 
     Public Function Checked(ByVal Row As Integer, ByVal Id As String) As Boolean
         Return Input("rptDetails_ctl0" & Row & "_" & Id & "_\d+").Contains("checked")
+    End Function
+
+    ''' <summary>The text of the option that a row's list shows.</summary>
+    Public Function Selected(ByVal Row As Integer, ByVal Id As String) As String
+        Dim List As String = Regex.Match(Html, "<select [^>]*id=""rptDetails_ctl0" & Row & "_" & Id & "_\d+"".*?</select>", RegexOptions.Singleline).Value
+        Return Regex.Match(List, "<option selected=""selected"" value=""[^""]*"">([^<]*)<").Groups(1).Value
     End Function
 
     ''' <summary>An input tag of the page, by a pattern of its id.</summary>

@@ -42,10 +42,10 @@ Public Module TestData
         Query(Sql, Args)
     End Sub
 
-    ''' <summary>The request's lines in item order: status, quantity and UOM quantity of the stage.</summary>
+    ''' <summary>The request's lines in item order: status, quantity, UOM quantity and UOM of the stage.</summary>
     Public Function Lines(ByVal SrcSlno As String, ByVal Stage As String) As String
         Dim Result As New List(Of String)
-        For Each Row As DataRow In Query("SELECT it_code, src_" & Stage & "status, src_" & Stage & "qty, src_" & Stage & "uomqty FROM strmeddetl" &
+        For Each Row As DataRow In Query("SELECT it_code, src_" & Stage & "status, src_" & Stage & "qty, src_" & Stage & "uomqty, src_" & Stage & "uomtype FROM strmeddetl" &
                                          " WHERE src_slno = @slno ORDER BY it_code", "slno", SrcSlno).Rows
             Result.Add(String.Join(" ", Row.ItemArray))
         Next

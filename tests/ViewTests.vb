@@ -15,9 +15,10 @@ Public Class ViewTests
             Assert.Equal("Needed This Week", Browser.Text("txtRemarks"))
             Assert.Matches("^\d\d/\d\d/\d{4} \d\d:\d\d:\d\d [AP]M$", Browser.Text("div_date"))
             Assert.Equal(If(Mode = "D", "Department Approval Details", "General Approval Details"), Browser.Text("TDisplay"))
-            Assert.Equal({"1 Consumables TGL Test gloves 20 500 2500.46", "2 Equipment TMN Test monitor A 0 1235 45000.00"}, Browser.Rows())
+            Assert.Equal({"1 Consumables TGL Test gloves 20 500 No. Pack Box 2500.46", "2 Equipment TMN Test monitor A 0 1235 No. Pack Box 45000.00"}, Browser.Rows())
             Assert.Equal({"3", "30", "S", "100", "10"}, {Browser.Value(1, "txtUomQty"), Browser.Value(1, "txtQty"), Browser.Value(1, "hidActualUomType"),
                          Browser.Value(1, "hidBoxQty"), Browser.Value(1, "hidPackQty")})
+            Assert.Equal("Pack", Browser.Selected(1, "selUom"))
             Assert.Equal("0", Browser.Value(2, "hidBoxQty"))
             ' The department's approval shows as saved; the general one has not begun.
             Assert.Equal(Mode = "D", Browser.Checked(1, "chkapproved"))
