@@ -59,4 +59,4 @@ for i in $(seq 60); do
     sleep 1
 done
 curl -sf -o /dev/null http://127.0.0.1:$PORT/SignIn.aspx
-echo "Open http://127.0.0.1:$PORT/SignIn.aspx?ReturnUrl=/Indent/ApprovedDetails.aspx%3FSrcSlno%3DR1001"
+echo "Open http://127.0.0.1:$PORT/SignIn.aspx?ReturnUrl=/Indent/ApprovedDetails.aspx%3FSrcSlno%3DR1001%26reqto%3DS%26stcode%3DST1"

@@ -14,3 +14,9 @@ INSERT INTO strmedmast (src_slno, sr_no, src_mhcode, src_oucode, src_reqto, st_c
     VALUES ('R1001', 'IND/2026/1001', 'H1', 'OU1', 'S', 'ST1', 'ward sister', 'urgent for the ward') ON CONFLICT DO NOTHING;
 INSERT INTO strmeddetl (src_slno, it_code, srn_qty, srn_uomqty, src_uomtype)
     VALUES ('R1001', 'IT1', 200, 2, 'B'), ('R1001', 'IT2', 1, 1, 'N'), ('R1001', 'IT3', 10, 10, 'N') ON CONFLICT DO NOTHING;
+-- Two earlier requests of the gloves to the main store, for F3's last three requests.
+INSERT INTO strmedmast (src_slno, sr_no, src_date, src_mhcode, src_oucode, src_reqto, st_code, src_request, src_apprstage)
+    VALUES ('R0999', 'IND/2026/0999', '2026-11-02 10:15', 'H1', 'OU1', 'S', 'ST1', 'ward sister', 'D'),
+           ('R1000', 'IND/2026/1000', '2026-11-20 09:30', 'H1', 'OU1', 'S', 'ST1', 'ward sister', 'D') ON CONFLICT DO NOTHING;
+INSERT INTO strmeddetl (src_slno, it_code, srn_qty, srn_uomqty, src_uomtype, src_deptstatus, src_deptqty, src_deptuomqty, src_deptuomtype)
+    VALUES ('R0999', 'IT1', 300, 3, 'B', 'Y', 300, 3, 'B'), ('R1000', 'IT1', 50, 5, 'S', 'P', 50, 5, 'S') ON CONFLICT DO NOTHING;

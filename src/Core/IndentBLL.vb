@@ -172,6 +172,15 @@ Namespace Cylaza.Sysatro.CAS.Core
             Return Done
         End Function
 
+        ''' <summary>The item's three latest live requests to the store or pharmacy OutletCode, newest first.</summary>
+        Public Function GetLastThreeRequestDetails(ByVal ItCode As String, ByVal OutletCode As String) As DataTable
+            Return _db.GetTable("SELECT m.sr_no, m.src_date, o.ouc_desc, d.srn_qty, CASE d.src_deptstatus WHEN 'Y' THEN 'Approved'" &
+                " WHEN 'P' THEN 'Pending' WHEN 'R' THEN 'Rejected' ELSE '' END AS deptstatus FROM strmeddetl d" &
+                " JOIN strmedmast m ON m.src_slno = d.src_slno LEFT JOIN outlet o ON o.ou_code = m.src_oucode" &
+                " WHERE d.it_code = @it AND @outlet IN (m.st_code, m.src_phacode) AND m.src_cancel = 'N' ORDER BY m.src_date DESC LIMIT 3",
+                "it", ItCode, "outlet", OutletCode)
+        End Function
+
         Private Shared Function StageColumn(ByVal Stage As String) As String
             Return If(Stage = "G", "gen", "dept")
         End Function
