@@ -824,8 +824,8 @@ Namespace ASP
             DirectCast(ctrl, IAttributeAccessor).SetAttribute("onfocus", "this.select();")
             DirectCast(ctrl, IAttributeAccessor).SetAttribute("Style", "width: 85%; text-align: right;")
             ctrl.CssClass = "Mandatory txtQty"
-            ' Browsers do not post disabled inputs, so txtQty sends nothing on postback.
-            ' hidActualSrnQty holds the same loaded SRN_QTY and is posted.
+            ' Browsers do not post disabled inputs: the head script enables txtQty just before the
+            ' save's click, so the computed quantity is posted. hidActualSrnQty holds the loaded SRN_QTY.
             DirectCast(ctrl, IAttributeAccessor).SetAttribute("disabled", "disabled")
             AddHandler ctrl.DataBinding, AddressOf __DataBinding__control26
             Return ctrl
