@@ -142,7 +142,7 @@ Partial Class Indent_ApprovedDetails
                 Clinic = IIf(IsDBNull(l_dt.Rows(0)("SRC_MHCODE")), "", l_dt.Rows(0)("SRC_MHCODE"))
                 dtClinic = New IndentBLL().GetMultiHospitalList(Clinic, "", "")
                 If dtClinic.Rows.Count > 0 Then
-                    divClinic.InnerText = IIf(IsDBNull(dtClinic.Rows(0)("MHC_DESC")), "", StrConv(dtClinic.Rows(0)("MHC_DESC"), VbStrConv.ProperCase))
+                    divClinic.InnerText = If(IsDBNull(dtClinic.Rows(0)("MHC_DESC")), "", StrConv(dtClinic.Rows(0)("MHC_DESC"), VbStrConv.ProperCase))
                 End If
 
                 Ouc_Desc = IIf(IsDBNull(l_dt.Rows(0)("ouc_desc")), "", l_dt.Rows(0)("ouc_desc"))
@@ -399,6 +399,8 @@ Partial Class Indent_ApprovedDetails
             End If
         Catch ex As Exception
             returnValue = False
+            _genFun.AddToLogFile("Method : " & System.Reflection.MethodInfo.GetCurrentMethod().Name & " , Exception: " & ex.Message + _
+                                 " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
         End Try
         Return returnValue
     End Function

@@ -667,7 +667,7 @@ Namespace ASP
             target.SetDataBoundString(3, Convert.ToString(Container.DataItem("ITC_DESC"), CultureInfo.CurrentCulture))
             ' A DBNull or "N" flag shows nothing. Any other value shows the "A" badge, the same
             ' one explained in divAsset under the table.
-            target.SetDataBoundString(4, Convert.ToString(IIf(IsDBNull(Container.DataItem("ITC_ASSESTITEM")), "", IIf(Container.DataItem("ITC_ASSESTITEM") = "N", "", "<b><span title='Asset Item' class='ItemType'>A</span></b>")), CultureInfo.CurrentCulture))
+            target.SetDataBoundString(4, Convert.ToString(If(IsDBNull(Container.DataItem("ITC_ASSESTITEM")), "", If(Container.DataItem("ITC_ASSESTITEM") = "N", "", "<b><span title='Asset Item' class='ItemType'>A</span></b>")), CultureInfo.CurrentCulture))
             ' Zero decimals and no digit grouping: 1234.6 shows as "1235", never "1,235". DBNull
             ' shows "0".
             target.SetDataBoundString(5, Convert.ToString(If(IsDBNull(Container.DataItem("OutletStock")), "0", FormatNumber(Container.DataItem("OutletStock"), 0, TriState.UseDefault, TriState.UseDefault, TriState.False)), CultureInfo.CurrentCulture))
