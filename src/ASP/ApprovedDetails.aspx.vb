@@ -113,19 +113,13 @@ Namespace ASP
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control2() As HtmlHead
             Dim ctrl As New HtmlHead("head")
-            Dim title As HtmlTitle = __BuildControl__control3()
             Dim parser As IParserAccessor = ctrl
-            parser.AddParsedSubObject(title)
-            Dim link1 As HtmlLink = __BuildControl__control4()
-            parser.AddParsedSubObject(link1)
-            Dim link2 As HtmlLink = __BuildControl__control5()
-            parser.AddParsedSubObject(link2)
-            Dim link3 As HtmlLink = __BuildControl__control6()
-            parser.AddParsedSubObject(link3)
-            Dim link4 As HtmlLink = __BuildControl__control7()
-            parser.AddParsedSubObject(link4)
-            Dim link5 As HtmlLink = __BuildControl__control8()
-            parser.AddParsedSubObject(link5)
+            parser.AddParsedSubObject(__BuildControl__control3())
+            parser.AddParsedSubObject(__BuildControl__control4())
+            parser.AddParsedSubObject(__BuildControl__control5())
+            parser.AddParsedSubObject(__BuildControl__control6())
+            parser.AddParsedSubObject(__BuildControl__control7())
+            parser.AddParsedSubObject(__BuildControl__control8())
             ' The head renders through __Render__control2 only. A child added here but not
             ' rendered there never reaches the browser.
             ctrl.SetRenderMethodDelegate(New RenderMethod(AddressOf __Render__control2))
@@ -541,8 +535,7 @@ Namespace ASP
             DirectCast(ctrl, IAttributeAccessor).SetAttribute("class", "Clear")
             Dim parser As IParserAccessor = ctrl
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            <div class=""bedshift_popup_txt1"">" & vbCrLf & "                                Approved By" & vbCrLf & "                            </div>" & vbCrLf & "                            "))
-            Dim userNameDiv As HtmlGenericControl = __BuildControldivusname()
-            parser.AddParsedSubObject(userNameDiv)
+            parser.AddParsedSubObject(__BuildControldivusname())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                        "))
             Return ctrl
         End Function
@@ -753,13 +746,10 @@ Namespace ASP
             ctrl.TemplateControl = Me
             ctrl.ID = "selUom"
             DirectCast(ctrl, IAttributeAccessor).SetAttribute("class", "Mandatory selUom")
-            Dim numberItem As ListItem = __BuildControl__control20()
             Dim parser As IParserAccessor = ctrl
-            parser.AddParsedSubObject(numberItem)
-            Dim packItem As ListItem = __BuildControl__control21()
-            parser.AddParsedSubObject(packItem)
-            Dim boxItem As ListItem = __BuildControl__control22()
-            parser.AddParsedSubObject(boxItem)
+            parser.AddParsedSubObject(__BuildControl__control20())
+            parser.AddParsedSubObject(__BuildControl__control21())
+            parser.AddParsedSubObject(__BuildControl__control22())
             Return ctrl
         End Function
 
@@ -918,49 +908,33 @@ Namespace ASP
             ' The opening row and first cell start here. The closing tags come from the last
             ' literal in this method, so the two must stay paired.
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                    <tr>" & vbCrLf & "                                        <td class='' style=""width: 4%;"">" & vbCrLf & "                                            "))
-            Dim itemIdHidden As HtmlInputHidden = __BuildControl__control13()
-            parser.AddParsedSubObject(itemIdHidden)
+            parser.AddParsedSubObject(__BuildControl__control13())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                            "))
-            Dim itemNameHidden As HtmlInputHidden = __BuildControl__control14()
-            parser.AddParsedSubObject(itemNameHidden)
+            parser.AddParsedSubObject(__BuildControl__control14())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                            "))
-            Dim serialHidden As HtmlInputHidden = __BuildControl__control15()
-            parser.AddParsedSubObject(serialHidden)
-            Dim itemLiteral As DataBoundLiteralControl = __BuildControl__control16()
-            parser.AddParsedSubObject(itemLiteral)
-            Dim uomQtyTextBox As TextBox = __BuildControl__control17()
-            parser.AddParsedSubObject(uomQtyTextBox)
+            parser.AddParsedSubObject(__BuildControl__control15())
+            parser.AddParsedSubObject(__BuildControl__control16())
+            parser.AddParsedSubObject(__BuildControl__control17())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                            "))
-            Dim actualUomQtyHidden As HtmlInputHidden = __BuildControl__control18()
-            parser.AddParsedSubObject(actualUomQtyHidden)
+            parser.AddParsedSubObject(__BuildControl__control18())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                        </td>" & vbCrLf & "                                        <td style=""width: 4%;"">" & vbCrLf & "                                            "))
-            Dim uomSelect As HtmlSelect = __BuildControl__control19()
-            parser.AddParsedSubObject(uomSelect)
+            parser.AddParsedSubObject(__BuildControl__control19())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                            "))
-            Dim actualUomTypeHidden As HtmlInputHidden = __BuildControl__control23()
-            parser.AddParsedSubObject(actualUomTypeHidden)
+            parser.AddParsedSubObject(__BuildControl__control23())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                            "))
-            Dim boxQtyHidden As HtmlInputHidden = __BuildControl__control24()
-            parser.AddParsedSubObject(boxQtyHidden)
+            parser.AddParsedSubObject(__BuildControl__control24())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                            "))
-            Dim packQtyHidden As HtmlInputHidden = __BuildControl__control25()
-            parser.AddParsedSubObject(packQtyHidden)
+            parser.AddParsedSubObject(__BuildControl__control25())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                        </td>" & vbCrLf & "                                        <td style=""width: 8%; text-align: right; padding-right: 5px;"">" & vbCrLf & "                                            "))
-            Dim qtyTextBox As TextBox = __BuildControl__control26()
-            parser.AddParsedSubObject(qtyTextBox)
+            parser.AddParsedSubObject(__BuildControl__control26())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                            "))
-            Dim actualSrnQtyHidden As HtmlInputHidden = __BuildControl__control27()
-            parser.AddParsedSubObject(actualSrnQtyHidden)
-            Dim stockLiteral As DataBoundLiteralControl = __BuildControl__control28()
-            parser.AddParsedSubObject(stockLiteral)
-            Dim approvedCheckBox As HtmlInputCheckBox = __BuildControl__control29()
-            parser.AddParsedSubObject(approvedCheckBox)
+            parser.AddParsedSubObject(__BuildControl__control27())
+            parser.AddParsedSubObject(__BuildControl__control28())
+            parser.AddParsedSubObject(__BuildControl__control29())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                        </td>" & vbCrLf & "                                        <td class='' style=""width: 8%"">" & vbCrLf & "                                            "))
-            Dim pendingCheckBox As HtmlInputCheckBox = __BuildControl__control30()
-            parser.AddParsedSubObject(pendingCheckBox)
+            parser.AddParsedSubObject(__BuildControl__control30())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                        </td>" & vbCrLf & "                                        <td class='' style=""width: 8%"">" & vbCrLf & "                                            "))
-            Dim rejectedCheckBox As HtmlInputCheckBox = __BuildControl__control31()
-            parser.AddParsedSubObject(rejectedCheckBox)
+            parser.AddParsedSubObject(__BuildControl__control31())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                        </td>" & vbCrLf & "                                    </tr>" & vbCrLf & "                                "))
         End Sub
 
@@ -1204,14 +1178,11 @@ Namespace ASP
             ctrl.ID = "StoreRequisition"
             Dim parser As IParserAccessor = ctrl
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "    "))
-            Dim scriptManager As ScriptManager = __BuildControlScriptManager1()
-            parser.AddParsedSubObject(scriptManager)
+            parser.AddParsedSubObject(__BuildControlScriptManager1())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "    "))
-            Dim progress As UpdateProgress = __BuildControlupdateProgress1()
-            parser.AddParsedSubObject(progress)
+            parser.AddParsedSubObject(__BuildControlupdateProgress1())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "    "))
-            Dim panel As UpdatePanel = __BuildControlUpdatePanel1()
-            parser.AddParsedSubObject(panel)
+            parser.AddParsedSubObject(__BuildControlUpdatePanel1())
             ' 48877 + 2118 = 50995. This is the last slice the page reads from the resource.
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(48877, 2118, True))
             Return ctrl
@@ -1224,12 +1195,10 @@ Namespace ASP
             InitializeCulture()
             Dim parser As IParserAccessor = __ctrl
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & vbCrLf & "<!DOCTYPE html PUBLIC ""-//W3C//DTD XHTML 1.0 Transitional//EN"" ""http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd"">" & vbCrLf & "<html xmlns=""http://www.w3.org/1999/xhtml"">" & vbCrLf))
-            Dim head As HtmlHead = __BuildControl__control2()
-            parser.AddParsedSubObject(head)
+            parser.AddParsedSubObject(__BuildControl__control2())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "<body>" & vbCrLf & "    "))
             ' The form has to wrap the ScriptManager, the panel and every posting control.
-            Dim form As HtmlForm = __BuildControlStoreRequisition()
-            parser.AddParsedSubObject(form)
+            parser.AddParsedSubObject(__BuildControlStoreRequisition())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "</body>" & vbCrLf & "</html>" & vbCrLf))
         End Sub
 
