@@ -407,52 +407,35 @@ Partial Class Indent_ApprovedDetails
     Public Function InsertGenIndentAuth(ByVal AppScrslno As String, ByVal AicSlno As String, ByVal concat As String, _
                                      ByVal Iactype As String, ByVal IacStatus As String, ByVal Uscode As String, ByVal Mhcode As String) As Object
 
-        Dim returnValue As Object
-        returnValue = New IndentBLL().InsertGenIndentAuth(AppScrslno, AicSlno, concat, Iactype, IacStatus, Uscode, Mhcode)
-
-        Return returnValue
+        Return New IndentBLL().InsertGenIndentAuth(AppScrslno, AicSlno, concat, Iactype, IacStatus, Uscode, Mhcode)
 
     End Function
 
     Public Function InsertAuth(ByVal srcslno As String, ByVal keyval As String, ByVal concat As String, _
                                 ByVal Iac_Status As String, ByVal Mhcode As String) As Object
 
-        Dim returnValue As Object
-        returnValue = objIndentBll.InsertAuthDetails(srcslno, keyval, concat, Iac_Status, Mhcode)
-        Return returnValue
+        Return objIndentBll.InsertAuthDetails(srcslno, keyval, concat, Iac_Status, Mhcode)
 
     End Function
     Public Function UpdateMaster(ByVal srcslno As String, ByVal MhCode As String, ByVal GenAppr As String) As Object
-        Dim returnValue As Object
-        returnValue = objIndentBll.UpdateMasterDetails(srcslno, MhCode, GenAppr)
-        Return returnValue
+        Return objIndentBll.UpdateMasterDetails(srcslno, MhCode, GenAppr)
 
     End Function
     Public Function UpdateDetail(ByVal strstatus As String, ByVal Qty As String, ByVal SrcSlno As String, _
                                   ByVal Itcode As String, ByVal MHCode As String, ByVal GenAppr As String) As Boolean
-        Dim Status As Boolean
-        Status = objIndentBll.UpdateApproveDetails(strstatus, Qty, SrcSlno, Itcode, MHCode, GenAppr)
-        Return Status
+        Return objIndentBll.UpdateApproveDetails(strstatus, Qty, SrcSlno, Itcode, MHCode, GenAppr)
     End Function
     Public Function UpdateIndentAuthMasterGenAppr(ByVal AppScrslno As String, ByVal MultiHos As String, ByVal MhCode As String) As Boolean
-        Dim Status As Boolean
-        Status = New IndentBLL().UpdateIndentAuthMasterGenAppr(AppScrslno, MultiHos, MhCode)
-        Return Status
+        Return New IndentBLL().UpdateIndentAuthMasterGenAppr(AppScrslno, MultiHos, MhCode)
     End Function
     Public Function updateStrmeddetlGenAppr(ByVal SrcSlno As String, ByVal ItCode As String, ByVal MultiHos As String, ByVal mhcode As String) As Boolean
-        Dim Status As Boolean
-        Status = New IndentBLL().updateStrmeddetlGenAppr(SrcSlno, ItCode, MultiHos, Session("HoCode"))
-        Return Status
+        Return New IndentBLL().updateStrmeddetlGenAppr(SrcSlno, ItCode, MultiHos, Session("HoCode"))
     End Function
 
     Public Function UpdateIndentAuthGeneralAppr(ByVal SrcSlno As String, ByVal MultiHos As String, ByVal Mhcode As String) As Boolean
-        Dim Status As Boolean
-        Status = New IndentBLL().UpdateIndentAuthGeneralAppr(SrcSlno, MultiHos, Session("HoCode"))
-        Return Status
+        Return New IndentBLL().UpdateIndentAuthGeneralAppr(SrcSlno, MultiHos, Session("HoCode"))
     End Function
     Public Function DeleteDeptArrovalDetails(ByVal SrcSlno As String, ByVal MultiHos As String, ByVal Mhcode As String) As Boolean
-        Dim Status As Boolean
-        Status = New IndentBLL().DeleteDeptArrovalDetails(SrcSlno, MultiHos, Session("HoCode"))
-        Return Status
+        Return New IndentBLL().DeleteDeptArrovalDetails(SrcSlno, MultiHos, Session("HoCode"))
     End Function
 End Class
