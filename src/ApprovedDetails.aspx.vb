@@ -228,10 +228,10 @@ Partial Class Indent_ApprovedDetails
             _dto.APC_MODULE = "IT"
             _dto.APC_DOCNO = SrcSlno
 
-            Dim strDate As Date
-            _genFun.ConvertToDate(div_date.InnerText, strDate, "dd/MM/yyyy hh:mm:ss tt")
+            Dim DocDate As Date
+            _genFun.ConvertToDate(div_date.InnerText, DocDate, "dd/MM/yyyy hh:mm:ss tt")
 
-            _dto.APD_DOCDATE = strDate
+            _dto.APD_DOCDATE = DocDate
             _dto.APC_TYPE = "CANCELLED INDENT REQUEST"
             _dto.APC_BEFORE = "Active - Not Deleted"
             _dto.APC_ACTION = "C"
@@ -240,7 +240,7 @@ Partial Class Indent_ApprovedDetails
             _dto.US_CODE = Session("UserCode")
             _dto.APC_REASON = hdnDeleteReason.Value
             _dto.CREATED_US_CODE = Session("UserCode")
-            _dto.apc_mhcode = Session("HoCode")
+            _dto.APC_MHCODE = Session("HoCode")
             _dto.APC_MACHINE = _genFun.GetClientIPAddress()
             _dto.APC_OSUSER = System.Environment.UserName
             _dto.APC_MODULEFROM = "WEBMODULE"

@@ -104,7 +104,7 @@ Namespace Cylaza.Sysatro.CAS.Core
                         " @before, @action, @after, @ptno, @uscode, @reason, @created, @mhcode, @machine, @osuser, @modulefrom)",
                         "module", dto.APC_MODULE, "docno", dto.APC_DOCNO, "docdate", dto.APD_DOCDATE, "type", dto.APC_TYPE, "before", dto.APC_BEFORE,
                         "action", dto.APC_ACTION, "after", dto.APC_AFTER, "ptno", dto.PT_NO, "uscode", dto.US_CODE, "reason", dto.APC_REASON,
-                        "created", dto.CREATED_US_CODE, "mhcode", dto.apc_mhcode, "machine", dto.APC_MACHINE, "osuser", dto.APC_OSUSER,
+                        "created", dto.CREATED_US_CODE, "mhcode", dto.APC_MHCODE, "machine", dto.APC_MACHINE, "osuser", dto.APC_OSUSER,
                         "modulefrom", dto.APC_MODULEFROM)
                 End If
             Finally

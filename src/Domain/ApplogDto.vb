@@ -15,7 +15,7 @@ Namespace Cylaza.Sysatro.CAS.Domain
         Public Property US_CODE As String
         Public Property APC_REASON As String
         Public Property CREATED_US_CODE As String
-        Public Property apc_mhcode As String
+        Public Property APC_MHCODE As String
         Public Property APC_MACHINE As String
         Public Property APC_OSUSER As String
         Public Property APC_MODULEFROM As String
